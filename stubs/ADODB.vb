@@ -1,0 +1,57 @@
+' Stand-in for ADO's ADODB (COM, Jet OLEDB): no COM and no Jet here, so the database named by
+' "Data Source=" is a SQLite file and the statements run on SQLite through Mono.Data.Sqlite.
+' Only the members SQL_engine calls.
+Imports Mono.Data.Sqlite
+
+Namespace ADODB
+
+    Public Enum CursorTypeEnum
+        adOpenDynamic = 2
+    End Enum
+
+    Public Enum LockTypeEnum
+        adLockOptimistic = 3
+    End Enum
+
+    Public Class Connection
+        Friend Db As SqliteConnection
+
+        ''' <summary>Opens the database file; an error when the file does not exist.</summary>
+        Public Sub Open(ByVal ConnectionString As String)
+            Db = New SqliteConnection("Data Source=" & DataSource(ConnectionString) & ";FailIfMissing=True")
+            Db.Open()
+        End Sub
+
+        Public Sub Close()
+            Db.Close()
+        End Sub
+
+        ''' <summary>The value of the "Data Source=" part, as written.</summary>
+        Friend Shared Function DataSource(ByVal ConnectionString As String) As String
+            For Each part As String In ConnectionString.Split(";"c)
+                If part.Trim().StartsWith("Data Source=", StringComparison.OrdinalIgnoreCase) Then
+                    Return part.Substring(part.IndexOf("="c) + 1).Trim()
+                End If
+            Next
+            Throw New ArgumentException("No Data Source in the connection string.")
+        End Function
+    End Class
+
+    Public Class Recordset
+        Private mReader As SqliteDataReader
+
+        ''' <summary>Runs the statement; one that returns rows stays open until Close.</summary>
+        Public Sub Open(ByVal Source As String, ByVal ActiveConnection As Connection, ByVal CursorType As CursorTypeEnum, ByVal LockType As LockTypeEnum)
+            Using cmd As New SqliteCommand(Source, ActiveConnection.Db)
+                mReader = cmd.ExecuteReader()
+            End Using
+            If mReader.FieldCount = 0 Then Close()
+        End Sub
+
+        Public Sub Close()
+            If mReader IsNot Nothing Then mReader.Close()
+            mReader = Nothing
+        End Sub
+    End Class
+
+End Namespace
