@@ -412,18 +412,33 @@ LO:
     End Sub
 
     Private Sub SQL_Engine_restart_finished(ByVal rstCode As Integer) Handles mSQLWorker.SQL_engine_restart_completed
-        ' 400 means a successful restart, which reruns the full startup. False compares as 0, so 0
-        ' means failure. mRestartSQLApp is cleared for every code.
+        ' 400 means a successful restart, which reruns the full startup; 401 is a failure and 402
+        ' an error. mRestartSQLApp is cleared for every code.
         If (rstCode = 400) Then
             StartMain()
             Show_TaskIcon_message(n_Icon, "Flatdata engine restart completed...", 1, 10)
-        ElseIf (rstCode = False) Then
+        ElseIf (rstCode = 401) Then
             Show_TaskIcon_message(n_Icon, "Flatdata engine restart failure...", 2, 10)
-        ElseIf (rstCode = -1) Then
+        ElseIf (rstCode = 402) Then
             Show_TaskIcon_message(n_Icon, "Flatdata engine restart error...", 2, 10)
         End If
         mRestartSQLApp = 0
     End Sub
+    Private Sub tmrChkCSV_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If mCountdown > 0 Then
+            mCountdown -= 1
+            Exit Sub
+        End If
+        If mRestartSQLApp = 1 Then
+            mSQLWorker.Activate_Restart()
+            Enable_Menu_list()
+        ElseIf mDB_Table_status = 2 Then
+            If CSV_tableCol_create(mSQLWorker.OPCLog_directory) = 1 Then mDB_Table_status = 1
+        ElseIf mStartConvert = True Then
+            CSV_Exporting()
+        End If
+    End Sub
+
     Private Sub CSV_Exporting()
         On Error GoTo LO
         Dim mDBStatus As Boolean
