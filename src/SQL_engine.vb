@@ -783,7 +783,7 @@ ErrHandle:
         '____________________start verification of the existance of the new file, new subfolders, duplicates
         '----------------------------------------------------
         If FileToMove = "" Then
-            DiagFile = SourceFilename.Replace(mOPCLog_folder & "\", "")
+            DiagFile = Path.GetFileName(SourceFilename)
             newDest = Destfolder & "\" & DiagFile
         Else
             newDest = Destfolder & "\" & FileToMove
