@@ -44,6 +44,7 @@ Public Class TrayMenuTests
         Dim move As New MouseEventArgs(MouseButtons.None, 0, 2, 2, 0)
 
         Assert.True(a.Visible)
+        Assert.NotNull(a.picLogo.Image)
         CallPrivate(a.lblSite, "OnMouseMove", move)
         CallPrivate(a.lblEmail, "OnMouseMove", move)
         Assert.Equal({Color.Red, Color.Red}, {a.lblSite.ForeColor, a.lblEmail.ForeColor})
