@@ -28,12 +28,7 @@ Namespace ADODB
 
         ''' <summary>The value of the "Data Source=" part, as written.</summary>
         Friend Shared Function DataSource(ByVal ConnectionString As String) As String
-            For Each part As String In ConnectionString.Split(";"c)
-                If part.Trim().StartsWith("Data Source=", StringComparison.OrdinalIgnoreCase) Then
-                    Return part.Substring(part.IndexOf("="c) + 1).Trim()
-                End If
-            Next
-            Throw New ArgumentException("No Data Source in the connection string.")
+            Return ConnectionString.Split({"Data Source="}, StringSplitOptions.None)(1).Split(";"c)(0)
         End Function
     End Class
 

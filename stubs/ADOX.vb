@@ -8,9 +8,6 @@ Namespace ADOX
         Public Sub Create(ByVal ConnectionString As String)
             Using db As New SqliteConnection("Data Source=" & ADODB.Connection.DataSource(ConnectionString))
                 db.Open()
-                Using cmd As New SqliteCommand("PRAGMA user_version = 0", db)
-                    cmd.ExecuteNonQuery()
-                End Using
             End Using
         End Sub
     End Class

@@ -67,7 +67,7 @@ Public MustInherit Class FlatdataTest
     End Sub
 
     Protected Function Rows(Optional ByVal table As String = "T1") As Integer
-        Using c As New SqliteConnection("Data Source=" & Db & ";FailIfMissing=True")
+        Using c As New SqliteConnection("Data Source=" & Db)
             c.Open()
             Using cmd As New SqliteCommand("SELECT COUNT(*) FROM " & table, c)
                 Return CInt(cmd.ExecuteScalar())
