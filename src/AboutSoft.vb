@@ -21,6 +21,7 @@ Public NotInheritable Class AboutSoft
 
         Dim hprocess As Process 'Creates new process instance
         hprocess = System.Diagnostics.Process.Start(URL)
+        If hprocess IsNot Nothing Then hprocess.Dispose()
 
     End Sub
 

@@ -19,6 +19,7 @@ Public Class SQL_engine
     Dim mCSV_SQL_import As Boolean = False
     Dim mCSV_BKOption As Integer = 0
     Dim currTblCol() As String
+    Dim mCSVImported As New List(Of String)
     Dim mMainform As frmSQLConverter
 
     Public Event SQL_engine_restart_completed(ByVal RST_status As Integer)
@@ -137,6 +138,7 @@ ErrHandle:
         IsDBTable = ErrCode
         Exit Function
 ErrHandle:
+        If mCnx.State = ObjectStateEnum.adStateOpen Then mCnx.Close()
         mrs = Nothing
         mCnx = Nothing
         IsDBTable = -1
@@ -364,6 +366,7 @@ ErrHandle:
             ConnectDB = ErrCode
             Exit Function
         Else
+            If mDBconnection = True Then DBConn.Close()
             mDBconnection = False
             rs = Nothing
             DBConn = Nothing
@@ -374,7 +377,7 @@ ErrHandle:
         ConnectDB = -1
         Exit Function
     End Function
-    Private Function InsertQuery(Optional ByVal SQLcmd As String = "") As Integer
+    Private Function InsertQuery(Optional ByVal SQLcmd As String = "", Optional ByVal SQLvalues() As String = Nothing) As Integer
         On Error GoTo ErrHandle
         Dim mQueryStr As String = ""
         Dim ErrCode As Integer = 0
@@ -391,13 +394,22 @@ ErrHandle:
             mQueryStr = SQLcmd
         End If
 
-        rs.Open(mQueryStr, DBConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        If SQLvalues Is Nothing Then
+            rs.Open(mQueryStr, DBConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+        Else
+            Dim mCmd As New ADODB.Command
+            mCmd.ActiveConnection = DBConn
+            mCmd.CommandText = mQueryStr
+            For Each mValue As String In SQLvalues
+                mCmd.Parameters.Append(mCmd.CreateParameter("", DataTypeEnum.adVarChar, ParameterDirectionEnum.adParamInput, 100, mValue))
+            Next
+            mCmd.Execute()
+        End If
         InsertQuery = 1
         Exit Function
 ErrHandle:
         RaiseEvent DB_Insert_Error(100, "")
-        rs = Nothing
-        DBConn = Nothing
+        rs = New ADODB.Recordset
         InsertQuery = -1
         Exit Function
 
@@ -483,7 +495,7 @@ ErrHandle:
             If Check_File_extension(foundFile.ToString) <> 1 Then
                 RaiseEvent DB_Insert_Error(500, foundFile.ToString)
                 System.IO.File.Delete(foundFile.ToString)
-            ElseIf System.IO.File.Exists(foundFile.ToString) = True Then
+            ElseIf System.IO.File.Exists(foundFile.ToString) = True And Not mCSVImported.Contains(foundFile & File.GetLastWriteTimeUtc(foundFile)) Then
                 '---------------------------------------------------
                 '                   If the main thread has areadly reach the 
                 '                       available treads(fcountmain), exit loop
@@ -640,6 +652,7 @@ ErrHandle:
         Dim filename As String = ""
         Dim ActionBackupCode As Integer = 0
         Dim strArray() As String
+        Dim strValues() As String
 
         errCode = 0
         '--------------------------------------------------
@@ -698,20 +711,55 @@ ErrHandle:
             ElseIf ActionBackupCode = 40 Then
                 RaiseEvent DB_Insert_Error(302, CSV_False)
             End If
+            '-----------------------------------------------
+            '       A file left in the folder (option 0, 1 or a failed
+            '       move) is not imported again while unchanged
+            '-----------------------------------------------
+            If File.Exists(filename) Then mCSVImported.Add(filename & File.GetLastWriteTimeUtc(filename))
 
             Dim mSQLCom As String = ""
             For cntr = 1 To UBound(strArray)
                 If strArray(cntr) <> "" And mDBconnection = True Then
-                    mSQLCom = "INSERT INTO " & mDBTable & " (" & mColCmdStr & ") VALUES (" & strArray(cntr) & ")"
-                    InsertQuery(mSQLCom)
+                    strValues = Get_CSV_Values(strArray(cntr))
+                    mSQLCom = "INSERT INTO " & mDBTable & " (" & mColCmdStr & ") VALUES (" & String.Join(",", Enumerable.Repeat("?", strValues.Length)) & ")"
+                    If InsertQuery(mSQLCom, strValues) <> 1 Then errCode = 1
                 End If
             Next
-            RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, 0)
+            RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, errCode)
         End SyncLock
         Exit Sub
 ErrHandle:
+        RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, 1)
         Exit Sub
     End Sub
+
+    ''' <summary>
+    ''' The values of one CSV data line: split on the commas outside 'quoted' values, a quoted
+    ''' value taken without its quotes and with '' as one quote.
+    ''' </summary>
+    Private Function Get_CSV_Values(ByVal mLine As String) As String()
+        Dim mValues As New List(Of String)
+        Dim mItem As String = ""
+        Dim mQuoted As Boolean = False
+        Dim cntr As Integer = 0
+
+        For cntr = 0 To mLine.Length - 1
+            If mLine(cntr) = "'" And mQuoted And cntr < mLine.Length - 1 AndAlso mLine(cntr + 1) = "'" Then
+                mItem &= "'"
+                cntr += 1
+            ElseIf mLine(cntr) = "'" And (mQuoted Or mItem.Trim = "") Then
+                If Not mQuoted Then mItem = ""
+                mQuoted = Not mQuoted
+            ElseIf mLine(cntr) = "," And Not mQuoted Then
+                mValues.Add(mItem)
+                mItem = ""
+            Else
+                mItem &= mLine(cntr)
+            End If
+        Next
+        mValues.Add(mItem)
+        Get_CSV_Values = mValues.ToArray
+    End Function
 
 
     Private Function Start_CSV_backup(ByVal filename As String, ByVal BackupOption As Integer, ByVal BackupDestination As String, Optional ByRef mErrFile As String = "") As Integer

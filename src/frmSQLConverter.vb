@@ -566,7 +566,10 @@ LO:
     End Sub
 
     Private Sub mnuConfiguration_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuConfiguration.Click
-        frmSetting.Show()
+        ' The dialog closes itself when gen.xml can't be read.
+        With frmSetting
+            If Not .IsDisposed Then .Show()
+        End With
     End Sub
 
     Private Sub mnuStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuStop.Click

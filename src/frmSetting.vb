@@ -31,12 +31,14 @@ Public Class frmSetting
             MsgBox("Failed to load the database parameters !", vbOKOnly + MsgBoxStyle.Critical, "Flatdata error")
             xmlParse = Nothing
             Me.Close()
+            Exit Sub
         End If
 
         If xmlParse.Read_data("operation", appParams) <> 1 Then
             MsgBox("Failed to load the operational parameters !", vbOKOnly + MsgBoxStyle.Critical, "Flatdata error")
             xmlParse = Nothing
             Me.Close()
+            Exit Sub
         End If
 
         ' Expects at least five database values in this order: path, table, columns, dbCreate,
@@ -374,7 +376,7 @@ ErrorHandler:
             ' one fails.
             XML = Nothing
             MsgBox("Failed to update the parameter setting !", vbOKOnly + MsgBoxStyle.Critical, "Flatdata error")
-
+            Exit Sub
         End If
 
         ' Runs after the file write, but mDBRead and mOpeRead still hold the values loaded when

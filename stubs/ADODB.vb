@@ -13,6 +13,19 @@ Namespace ADODB
         adLockOptimistic = 3
     End Enum
 
+    Public Enum DataTypeEnum
+        adVarChar = 200
+    End Enum
+
+    Public Enum ParameterDirectionEnum
+        adParamInput = 1
+    End Enum
+
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Public Class Connection
         Friend Db As SqliteConnection
 
@@ -25,6 +38,13 @@ Namespace ADODB
         Public Sub Close()
             Db.Close()
         End Sub
+
+        Public ReadOnly Property State() As ObjectStateEnum
+            Get
+                If Db IsNot Nothing AndAlso Db.State = System.Data.ConnectionState.Open Then Return ObjectStateEnum.adStateOpen
+                Return ObjectStateEnum.adStateClosed
+            End Get
+        End Property
 
         ''' <summary>The value of the "Data Source=" part, as written.</summary>
         Friend Shared Function DataSource(ByVal ConnectionString As String) As String
@@ -46,6 +66,38 @@ Namespace ADODB
         Public Sub Close()
             If mReader IsNot Nothing Then mReader.Close()
             mReader = Nothing
+        End Sub
+    End Class
+
+    Public Class Parameter
+        Friend Value As Object
+    End Class
+
+    Public Class Parameters
+        Friend Items As New List(Of Parameter)
+
+        Public Sub Append(ByVal Item As Parameter)
+            Items.Add(Item)
+        End Sub
+    End Class
+
+    ''' <summary>A statement whose ? marks take the appended parameters' values, in order.</summary>
+    Public Class Command
+        Public ActiveConnection As Connection
+        Public CommandText As String
+        Public ReadOnly Parameters As New Parameters
+
+        Public Function CreateParameter(ByVal Name As String, ByVal Type As DataTypeEnum, ByVal Direction As ParameterDirectionEnum, ByVal Size As Integer, ByVal Value As Object) As Parameter
+            Return New Parameter With {.Value = Value}
+        End Function
+
+        Public Sub Execute()
+            Using cmd As New SqliteCommand(CommandText, ActiveConnection.Db)
+                For Each p As Parameter In Parameters.Items
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = p.Value})
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
         End Sub
     End Class
 

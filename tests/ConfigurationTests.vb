@@ -34,6 +34,15 @@ Public Class ConfigurationTests
     End Sub
 
     <Fact>
+    Public Sub UnreadableGenXmlIsReportedOnceAndTheDialogStaysClosed()
+        WriteGen("", False, 2)
+        Dim f As frmSQLConverter = Flatdata.My.MyProject.Forms.frmSQLConverter
+        File.Delete(GenXml)
+
+        Assert.Equal({"Failed to load the database parameters !"}, Answer(AddressOf f.mnuConfiguration.PerformClick, DialogResult.OK))
+    End Sub
+
+    <Fact>
     Public Sub EmptyRequiredFieldTurnsGreenAndApplyIsRefused()
         WriteGen("", False, 2)
         Dim s As frmSetting = OpenFromTray()

@@ -19,6 +19,20 @@ Public Class ConverterTickTests
     End Sub
 
     <Fact>
+    Public Sub EmptyCsvFileDoesNotStopTheImport()
+        MakeTable("T1", "[Timestamp]", "[Values]", "[Qualities]")
+        WriteGen(Header, True, 2)
+        File.WriteAllText(Path.Combine(Csv, "empty.csv"), "")
+        Dim f As frmSQLConverter = Converter()
+
+        Tick(f, 6)
+        WriteCsv("a.csv", Header, "'2024-01-01 10:00','1.5','Good'")
+        Tick(f)
+
+        Assert.Equal(1, Rows())
+    End Sub
+
+    <Fact>
     Public Sub FirstCsvHeaderBecomesTheTable()
         WriteGen("", False, 3)
         WriteCsv("a.csv", "Tag,Timestamp,Values", "'t1','2024','1'", "'t2','2025','2'")

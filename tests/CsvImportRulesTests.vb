@@ -5,7 +5,7 @@ Public Class CsvImportRulesTests
     Private ReadOnly mErrors As New List(Of Integer)
 
     ''' <summary>One pass over the CSV folder with the table T1 of the Header columns.</summary>
-    Private Sub ImportPass(ByVal backupOption As Integer)
+    Private Function ImportPass(ByVal backupOption As Integer) As SQL_engine
         Dim engine As SQL_engine = MakeTable("T1", "[Timestamp]", "[Values]", "[Qualities]")
         AddHandler engine.DB_Insert_Error, Sub(id, note) mErrors.Add(id)
         engine.DBPath = Db
@@ -15,22 +15,50 @@ Public Class CsvImportRulesTests
         engine.CSV_backup_option = backupOption
         Assert.Equal(1, engine.ConnectDB(True))
         engine.Start_Open_CSV()
-    End Sub
+        Return engine
+    End Function
 
     <Theory>
     <InlineData(0, True, False)>
     <InlineData(1, True, True)>
     <InlineData(2, False, True)>
     <InlineData(3, False, False)>
-    Public Sub BackupOptionHandlesTheImportedFile(ByVal backupOption As Integer, ByVal staysInCsv As Boolean, ByVal inBackup As Boolean)
+    Public Sub BackupOptionHandlesTheImportedFileOnce(ByVal backupOption As Integer, ByVal staysInCsv As Boolean, ByVal inBackup As Boolean)
         WriteCsv("a.csv", Header, "'2024-01-01','1','Good'", "'2024-01-02','2','Good'")
 
-        ImportPass(backupOption)
+        Dim engine As SQL_engine = ImportPass(backupOption)
+        engine.Reset_Insert_Thread_status(0)
+        engine.Start_Open_CSV()
 
         Assert.Equal(2, Rows())
         Assert.Equal(staysInCsv, File.Exists(Path.Combine(Csv, "a.csv")))
         Assert.Equal(inBackup, File.Exists(Path.Combine(Backup, "a.csv")))
         Assert.Empty(mErrors)
+    End Sub
+
+    <Fact>
+    Public Sub DataLinesAreWrittenAsValuesQuotedOrNot()
+        WriteCsv("a.csv", Header, "'2024-01-01 10:00','O''Neil, 1.5','Good'", "2024-01-02 10:00,2.5,Bad")
+
+        ImportPass(3)
+
+        Using c As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Db)
+            c.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT group_concat([Timestamp] || '|' || [Values] || '|' || [Qualities], ';') FROM T1", c)
+                Assert.Equal("2024-01-01 10:00|O'Neil, 1.5|Good;2024-01-02 10:00|2.5|Bad", cmd.ExecuteScalar())
+            End Using
+        End Using
+        Assert.Empty(mErrors)
+    End Sub
+
+    <Fact>
+    Public Sub FailedLineIsReportedAndLaterLinesStillWritten()
+        WriteCsv("a.csv", Header, "'2024-01-01','1'", "'2024-01-02','2','Good'")
+
+        ImportPass(3)
+
+        Assert.Equal(1, Rows())
+        Assert.Equal({100}, mErrors)
     End Sub
 
     <Fact>
