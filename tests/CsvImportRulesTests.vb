@@ -42,12 +42,8 @@ Public Class CsvImportRulesTests
 
         ImportPass(3)
 
-        Using c As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Db)
-            c.Open()
-            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT group_concat([Timestamp] || '|' || [Values] || '|' || [Qualities], ';') FROM T1", c)
-                Assert.Equal("2024-01-01 10:00|O'Neil, 1.5|Good;2024-01-02 10:00|2.5|Bad", cmd.ExecuteScalar())
-            End Using
-        End Using
+        Assert.Equal("2024-01-01 10:00|O'Neil, 1.5|Good;2024-01-02 10:00|2.5|Bad",
+                     Scalar("SELECT group_concat([Timestamp] || '|' || [Values] || '|' || [Qualities], ';') FROM T1"))
         Assert.Empty(mErrors)
     End Sub
 

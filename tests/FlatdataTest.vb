@@ -67,10 +67,15 @@ Public MustInherit Class FlatdataTest
     End Sub
 
     Protected Function Rows(Optional ByVal table As String = "T1") As Integer
+        Return CInt(Scalar("SELECT COUNT(*) FROM " & table))
+    End Function
+
+    ''' <summary>The first value that the query gives on the test database.</summary>
+    Protected Function Scalar(ByVal sql As String) As Object
         Using c As New SqliteConnection("Data Source=" & Db)
             c.Open()
-            Using cmd As New SqliteCommand("SELECT COUNT(*) FROM " & table, c)
-                Return CInt(cmd.ExecuteScalar())
+            Using cmd As New SqliteCommand(sql, c)
+                Return cmd.ExecuteScalar()
             End Using
         End Using
     End Function
