@@ -454,7 +454,7 @@ LO:
             Exit Sub
         End If
         ' Any file counts here, not only CSV files.
-        If Directory.GetFiles(mOPCdir).Length < 1 Then Exit Sub
+        If Directory.GetFiles(mOPCdir).Length < CSV_MIN_FILE Then Exit Sub
         ' Polling stays off until DB_Insert_write_completed turns it back on, so a second pass
         ' cannot start while one is running.
         mStartConvert = False
@@ -480,13 +480,13 @@ LO:
         Dim tFile As String
         CSV_tableCol_create = 0
         If Not Directory.Exists(CSVpath) Then Exit Function
-        If Directory.GetFiles(CSVpath).Length < 1 Then
+        If Directory.GetFiles(CSVpath).Length < CSV_MIN_FILE Then
             Exit Function
         End If
         ' The first existing file wins; GetFiles does not promise any order, so with several files
         ' the header source can vary.
         For Each tFile In Directory.GetFiles(CSVpath)
-            If Directory.GetFiles(CSVpath).Length < 1 Then Exit Function
+            If Directory.GetFiles(CSVpath).Length < CSV_MIN_FILE Then Exit Function
             If File.Exists(tFile.ToString()) Then
                 fileName = tFile.ToString
                 Exit For
