@@ -122,7 +122,7 @@ LO:
         n_Icon.Text = "Flatdata version 1.56D - Starting..."
         '/Check csv file's directery
         If Not Directory.Exists(mSQLWorker.OPCLog_directory) Then
-            Show_TaskIcon_message(n_Icon, "  CSV file folder not found...", 3, 10)
+            Show_TaskIcon_message(n_Icon, "  CSV file folder not found...", ToolTipIcon.Error, 10)
         End If
         '/creating database column name
         '/if database column from config file is given 
@@ -134,7 +134,7 @@ LO:
             Change_Icon(Application.StartupPath & "\sql_conv.ico", n_Icon)
             n_Icon.Text = "Flatdata version 1.56D - Running"
             If mDB_Table_status = 2 Then
-                Show_TaskIcon_message(n_Icon, "  Waiting for CSV file...", 1, 50)
+                Show_TaskIcon_message(n_Icon, "  Waiting for CSV file...", ToolTipIcon.Info, 50)
             End If
         ElseIf mDB_Table_status = 3 Then
             Change_Icon(Application.StartupPath & "\stop.ico", n_Icon)
@@ -353,24 +353,24 @@ LO:
         '302    Error occured while dealing CSV file.
 
         If (errID = 100) Then
-            Show_TaskIcon_message(n_Icon, "Failed to write CSV data into database...", 3, 50)
+            Show_TaskIcon_message(n_Icon, "Failed to write CSV data into database...", ToolTipIcon.Error, 50)
         ElseIf (errID = 201) Then
             Show_TaskIcon_message(n_Icon, "CSV file's column name is different from current DB table..." & _
                                   vbNewLine & _
                                   "Filename: " & _
-                                  ErrorNote, 3, 50)
+                                  ErrorNote, ToolTipIcon.Error, 50)
         ElseIf (errID = 300) Then
             Show_TaskIcon_message(n_Icon, "Backup option 1 - Failed to copy CSV file." & vbNewLine & _
-                                  "Filename: " & ErrorNote, 3, 50)
+                                  "Filename: " & ErrorNote, ToolTipIcon.Error, 50)
         ElseIf (errID = 301) Then
             Show_TaskIcon_message(n_Icon, "Backup option 2 - Failed to move CSV file." & vbNewLine & _
-                                 "Filename: " & ErrorNote, 3, 50)
+                                 "Filename: " & ErrorNote, ToolTipIcon.Error, 50)
         ElseIf (errID = 302) Then
             Show_TaskIcon_message(n_Icon, "Backup option 3 - Failed to delete CSV file." & vbNewLine & _
-                                 "Filename: " & ErrorNote, 3, 50)
+                                 "Filename: " & ErrorNote, ToolTipIcon.Error, 50)
         ElseIf (errID = 500) Then
             Show_TaskIcon_message(n_Icon, "Invalid file extension." & vbNewLine & _
-                                 "Filename: " & ErrorNote, 3, 50)
+                                 "Filename: " & ErrorNote, ToolTipIcon.Error, 50)
         End If
     End Sub
 
@@ -416,11 +416,11 @@ LO:
         ' an error. mRestartSQLApp is cleared for every code.
         If (rstCode = 400) Then
             StartMain()
-            Show_TaskIcon_message(n_Icon, "Flatdata engine restart completed...", 1, 10)
+            Show_TaskIcon_message(n_Icon, "Flatdata engine restart completed...", ToolTipIcon.Info, 10)
         ElseIf (rstCode = 401) Then
-            Show_TaskIcon_message(n_Icon, "Flatdata engine restart failure...", 2, 10)
+            Show_TaskIcon_message(n_Icon, "Flatdata engine restart failure...", ToolTipIcon.Warning, 10)
         ElseIf (rstCode = 402) Then
-            Show_TaskIcon_message(n_Icon, "Flatdata engine restart error...", 2, 10)
+            Show_TaskIcon_message(n_Icon, "Flatdata engine restart error...", ToolTipIcon.Warning, 10)
         End If
         mRestartSQLApp = 0
     End Sub
@@ -465,7 +465,7 @@ LO:
         mSQLWorker.Start_Open_CSV()
         Exit Sub
 LO:
-        Show_TaskIcon_message(n_Icon, "Failed to start CSV data conversion !", 3, 10)
+        Show_TaskIcon_message(n_Icon, "Failed to start CSV data conversion !", ToolTipIcon.Error, 10)
     End Sub
 
     ''' <summary>
@@ -580,7 +580,7 @@ LO:
             Exit Sub
         End If
         mStartConvert = False
-        Show_TaskIcon_message(n_Icon, "The data conversion is stopped by user.", 2, 50)
+        Show_TaskIcon_message(n_Icon, "The data conversion is stopped by user.", ToolTipIcon.Warning, 50)
         Change_Icon(Application.StartupPath & "\stop.ico", n_Icon)
         n_Icon.Text = "Flatdata version 1.56D - Stopped..."
         mnuStart.Enabled = True
@@ -595,7 +595,7 @@ LO:
             Exit Sub
         End If
         mStartConvert = True
-        Show_TaskIcon_message(n_Icon, "The data conversion is started by user.", 2, 50)
+        Show_TaskIcon_message(n_Icon, "The data conversion is started by user.", ToolTipIcon.Warning, 50)
         Change_Icon(Application.StartupPath & "\SQL_conv.ico", n_Icon)
         n_Icon.Text = "Flatdata version 1.56D - Running..."
         mnuStart.Enabled = False

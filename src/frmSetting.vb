@@ -386,7 +386,7 @@ ErrorHandler:
         If mDBChange = 1 Or mDBChange = 2 Then
 
             If Start_reset_SQLApp_engine() < 0 Then
-                frmSQLConverter.Show_TaskIcon_message(frmSQLConverter.n_Icon, "Failed to restart SQL App...", 1, 10)
+                frmSQLConverter.Show_TaskIcon_message(frmSQLConverter.n_Icon, "Failed to restart SQL App...", ToolTipIcon.Info, 10)
             End If
         End If
 
@@ -406,11 +406,11 @@ ErrorHandler:
         Dim result As MsgBoxResult
         Dim iStop As Integer = 0
 
-        result = MsgBox("The database parameters have been changed by user. To activate this new database parameters now, the Flatdata must be restarted." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Do you to stop the current job ?", vbYesNo + MsgBoxStyle.Question, "New database parameter activation")
+        result = MsgBox("The database parameters have been changed by user. To activate this new database parameters now, the Flatdata must be restarted." & vbCrLf & vbCrLf & "Do you to stop the current job ?", vbYesNo + MsgBoxStyle.Question, "New database parameter activation")
 
         'User can only activate new parameter at the next start.
         If result = MsgBoxResult.No Then
-            frmSQLConverter.Show_TaskIcon_message(frmSQLConverter.n_Icon, "The new database parameter will take effect after restarting Flatdata.", 3, 10)
+            frmSQLConverter.Show_TaskIcon_message(frmSQLConverter.n_Icon, "The new database parameter will take effect after restarting Flatdata.", ToolTipIcon.Error, 10)
             Return iStop
         Else
             'When user press the "Yes" button, the frmSQL will be restrted.
