@@ -146,7 +146,6 @@ ErrHandle:
     End Function
     Private Function Create_SQL_Col_str(ByVal colStr() As String) As String
         On Error GoTo ErrHandle
-        Dim mColItem() As String = colStr
         Dim mColCmd As String = ""
         Dim mitem As String = ""
         Dim ColCntr As Integer = 0
@@ -157,7 +156,7 @@ ErrHandle:
         '---------------------------------------------------
         '                   Verify empty name packet
         '---------------------------------------------------
-        If mColItem.Length < 1 Then
+        If colStr.Length < 1 Then
             Create_SQL_Col_str = ErrCode
             Exit Function
         End If
@@ -165,7 +164,7 @@ ErrHandle:
         '---------------------------------------------------
         '                   Start packet construction
         '---------------------------------------------------
-        For Each mitem In mColItem
+        For Each mitem In colStr
             mColCmd = mColCmd & mitem & ","
         Next
         mColCmd = mColCmd.Substring(0, mColCmd.Length - 1)
@@ -177,7 +176,6 @@ ErrHandle:
     End Function
     Private Function Add_TableColumn(ByVal Dbname As String, ByVal tablename As String, ByVal tblCol() As String) As Integer
         On Error GoTo ErrHandle
-        Dim mColItem() As String = tblCol
         Dim mColCmd As String = ""
         Dim mrs As Recordset
         Dim mCnx As ADODB.Connection
@@ -190,7 +188,7 @@ ErrHandle:
         '---------------------------------------------------
         mColCmd = ""
         mColCmd = "CREATE TABLE " & tablename & " ("
-        For Each mitem In mColItem
+        For Each mitem In tblCol
             mColCmd = mColCmd & mitem & " CHAR(100),"
         Next
         mColCmd = mColCmd.Substring(0, mColCmd.Length - 1)
@@ -271,7 +269,6 @@ ErrHandle:
     Public Function DB_CurrentTableColumns(ByVal mColName() As String) As Integer
         On Error GoTo ErrHandle
         Dim mStrCol As String = ""
-        Dim mardColName() As String = mColName
         Dim errCode As Integer = 0
 
         errCode = 0
@@ -279,7 +276,7 @@ ErrHandle:
         '                   create column str
         '               validate if column exists on the current table
         '---------------------------------------------------
-        mStrCol = Create_SQL_Col_str(mardColName)
+        mStrCol = Create_SQL_Col_str(mColName)
         If mStrCol = "" Then
             DB_CurrentTableColumns = errCode
             Exit Function
@@ -290,7 +287,7 @@ ErrHandle:
         End If
 
         mColCmdStr = mStrCol
-        currTblCol = mardColName
+        currTblCol = mColName
         DB_CurrentTableColumns = 1
         Exit Function
 ErrHandle:
@@ -492,10 +489,10 @@ ErrHandle:
                 Exit Sub
             End If
             '___________________if file is not csv, delete
-            If Check_File_extension(foundFile.ToString) <> 1 Then
-                RaiseEvent DB_Insert_Error(500, foundFile.ToString)
-                System.IO.File.Delete(foundFile.ToString)
-            ElseIf System.IO.File.Exists(foundFile.ToString) = True And Not mCSVImported.Contains(foundFile & File.GetLastWriteTimeUtc(foundFile)) Then
+            If Check_File_extension(foundFile) <> 1 Then
+                RaiseEvent DB_Insert_Error(500, foundFile)
+                System.IO.File.Delete(foundFile)
+            ElseIf System.IO.File.Exists(foundFile) = True And Not mCSVImported.Contains(foundFile & File.GetLastWriteTimeUtc(foundFile)) Then
                 '---------------------------------------------------
                 '                   If the main thread has areadly reach the 
                 '                       available treads(fcountmain), exit loop
@@ -503,7 +500,7 @@ ErrHandle:
                 If fcount >= fcountmain Then
                     Exit For
                 End If
-                mCSVMain(fcount) = foundFile.ToString
+                mCSVMain(fcount) = foundFile
                 fcount += 1
             End If
         Next
@@ -553,11 +550,11 @@ ErrHandle:
         Dim ErrCode As Integer = 0
 
         ErrCode = 0
-        filedir = filename.ToString
+        filedir = filename
         If filedir.Length > 1 Then
             cnt = filedir.Length - 3
             fileExt = filedir.Substring(0, cnt)
-            filedir = filedir.Replace(fileExt.ToString, "")
+            filedir = filedir.Replace(fileExt, "")
             If filedir.ToLower = "csv" Then
                 Check_File_extension = 1
                 Exit Function
@@ -578,8 +575,6 @@ ErrHandle:
 
     Private Function CSV_col_monitor(ByVal mColData As String, ByVal curCol() As String) As Integer
         On Error GoTo ErrHandle
-        Dim strDB As String = mColData
-        Dim mardColType() As String = curCol
         Dim fileColName() As String
         Dim ColChk As Integer = 0
         Dim ErrCode As Integer = 0
@@ -588,8 +583,8 @@ ErrHandle:
         '----------------------------------------------------
         '           Get to dB current columns
         '----------------------------------------------------
-        If GetTableColumn(strDB, fileColName) = 1 Then
-            If mardColType.Length = fileColName.Length And fileColName.Length >= 1 Then
+        If GetTableColumn(mColData, fileColName) = 1 Then
+            If curCol.Length = fileColName.Length And fileColName.Length >= 1 Then
                 For ColChk = 0 To UBound(fileColName)
                     If fileColName(ColChk).ToLower <> currTblCol(ColChk).ToLower Then
                         CSV_col_monitor = ErrCode
@@ -615,7 +610,6 @@ ErrHandle:
         Dim ColItem As String
         Dim cntr As Integer = 0
         Dim ErrCode As Integer = 0
-        Dim mStr As String = mColStr
 
 
         ErrCode = 0
@@ -623,7 +617,7 @@ ErrHandle:
             GetTableColumn = ErrCode
             Exit Function
         End If
-        tcol = mStr.Split(",")
+        tcol = mColStr.Split(",")
         If tcol.Length > 0 Then
             For cntr = 0 To UBound(tcol)
                 ColItem = tcol(cntr)
@@ -660,11 +654,11 @@ ErrHandle:
         '               Get file name accoding to the
         '                   thread name
         '--------------------------------------------------
-        If Thread.CurrentThread.Name.ToString = "csv1" Then
+        If Thread.CurrentThread.Name = "csv1" Then
             filename = mCSVMain(0)
-        ElseIf Thread.CurrentThread.Name.ToString = "csv2" Then
+        ElseIf Thread.CurrentThread.Name = "csv2" Then
             filename = mCSVMain(1)
-        ElseIf Thread.CurrentThread.Name.ToString = "csv3" Then
+        ElseIf Thread.CurrentThread.Name = "csv3" Then
             filename = mCSVMain(2)
         End If
 
@@ -695,7 +689,7 @@ ErrHandle:
             If CSV_col_monitor(strArray(0), currTblCol) <> 1 Then
                 Move_after_CSV_read(filename, mOPCLog_folder & "\error", 2) ' move to folder error
                 RaiseEvent DB_Insert_Error(201, filename)
-                RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, 1)
+                RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name, 1)
                 Thread.CurrentThread.Abort()
             End If
 
@@ -725,11 +719,11 @@ ErrHandle:
                     If InsertQuery(mSQLCom, strValues) <> 1 Then errCode = 1
                 End If
             Next
-            RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, errCode)
+            RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name, errCode)
         End SyncLock
         Exit Sub
 ErrHandle:
-        RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name.ToString, 1)
+        RaiseEvent DB_Insert_write_completed(Thread.CurrentThread.Name, 1)
         Exit Sub
     End Sub
 
@@ -764,9 +758,6 @@ ErrHandle:
 
     Private Function Start_CSV_backup(ByVal filename As String, ByVal BackupOption As Integer, ByVal BackupDestination As String, Optional ByRef mErrFile As String = "") As Integer
         On Error GoTo ErrHandle
-        Dim strFilename As String = filename
-        Dim mBackupOp As Integer = BackupOption
-        Dim mBackupDest As String = BackupDestination
         Dim ErrCode As Integer = 0
 
         ErrCode = 0
@@ -774,27 +765,27 @@ ErrHandle:
             Start_CSV_backup = 1
             Exit Function
         ElseIf mCSV_BKOption = 1 Then
-            If Move_after_CSV_read(strFilename, mBackupDest, mCSV_BKOption) <> 1 Then
-                mErrFile = strFilename
+            If Move_after_CSV_read(filename, BackupDestination, mCSV_BKOption) <> 1 Then
+                mErrFile = filename
                 Start_CSV_backup = 20
                 Exit Function
             End If
             Start_CSV_backup = 2
 
         ElseIf mCSV_BKOption = 2 Then
-            If Move_after_CSV_read(strFilename, mBackupDest, mCSV_BKOption) <> 1 Then
-                mErrFile = strFilename
+            If Move_after_CSV_read(filename, BackupDestination, mCSV_BKOption) <> 1 Then
+                mErrFile = filename
                 Start_CSV_backup = 30
                 Exit Function
             End If
             Start_CSV_backup = 3
 
         ElseIf mCSV_BKOption = 3 Then
-            If File.Exists(strFilename) = True Then
-                File.Delete(strFilename)
+            If File.Exists(filename) = True Then
+                File.Delete(filename)
                 Start_CSV_backup = 4
             Else
-                mErrFile = strFilename
+                mErrFile = filename
                 Start_CSV_backup = 40
                 Exit Function
             End If

@@ -91,15 +91,12 @@ Partial Public Class frmSQLConverter
 
     Public Sub Show_TaskIcon_message(ByRef mIcon As NotifyIcon, ByVal datamessages As String, ByVal mIconType As Int32, ByVal mIcontime As Int32)
         On Error GoTo LO
-        Dim tmpIcon As New NotifyIcon
-        ' The new NotifyIcon is replaced at once, so the balloon appears on the icon passed in.
         ' Any error is silently ignored.
-        tmpIcon = mIcon
         ' Type codes map to ToolTipIcon: 0 None, 1 Info, 2 Warning, 3 Error. The timeout is in
         ' milliseconds, and Windows applies its own display time.
-        tmpIcon.BalloonTipIcon = mIconType
-        tmpIcon.BalloonTipText = datamessages
-        tmpIcon.ShowBalloonTip(mIcontime)
+        mIcon.BalloonTipIcon = mIconType
+        mIcon.BalloonTipText = datamessages
+        mIcon.ShowBalloonTip(mIcontime)
         Exit Sub
 LO:
     End Sub
@@ -149,7 +146,6 @@ LO:
 
     Private Function GetTableColumn(ByVal mColStr As String, ByRef mColName As String()) As Integer
         On Error GoTo LO
-        Dim tmpStr As String = mColStr
         Dim strAry As String()
         Dim tmpstr2 As String
         Dim i As Integer = 0
@@ -161,7 +157,7 @@ LO:
         ' Splits on plain commas with no quote handling. Names matching timestamp, values or
         ' qualities in any case are bracketed with their case kept, e.g. "Time,Values,Tag" becomes
         ' {"Time", "[Values]", "Tag"}.
-        strAry = tmpStr.Split(",")
+        strAry = mColStr.Split(",")
         If strAry.Length > 0 Then
             Do While i <= UBound(strAry)
                 tmpstr2 = strAry(i)
@@ -487,8 +483,8 @@ LO:
         ' the header source can vary.
         For Each tFile In Directory.GetFiles(CSVpath)
             If Directory.GetFiles(CSVpath).Length < CSV_MIN_FILE Then Exit Function
-            If File.Exists(tFile.ToString()) Then
-                fileName = tFile.ToString
+            If File.Exists(tFile) Then
+                fileName = tFile
                 Exit For
             End If
         Next
@@ -512,12 +508,10 @@ LO:
     Public Function Get_CSV_TableColumn(ByVal filename As String) As String
         On Error GoTo LO
         Dim mStr As String = ""
-        Dim objFile As String
-        objFile = filename
-        If Not File.Exists(objFile) Then
+        If Not File.Exists(filename) Then
             Return mStr
         End If
-        Dim sr As StreamReader = File.OpenText(objFile)
+        Dim sr As StreamReader = File.OpenText(filename)
         ' Only the first line is read. An empty or missing file gives "", and then no table is
         ' built.
         While sr.EndOfStream = False
