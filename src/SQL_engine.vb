@@ -673,15 +673,15 @@ ErrHandle:
             '----------------------------------------------
             '           Open filestream
             '----------------------------------------------
-            Dim CSV_False As String
-            Dim start As StreamReader = System.IO.File.OpenText(filename)
-            While start.EndOfStream = False
+            Dim CSV_ErrFile As String
+            Dim sr As StreamReader = System.IO.File.OpenText(filename)
+            While sr.EndOfStream = False
                 ReDim Preserve strArray(cntr + 1)
-                strArray(cntr) = start.ReadLine
+                strArray(cntr) = sr.ReadLine
                 cntr += 1
             End While
-            start.Close()
-            start = Nothing
+            sr.Close()
+            sr = Nothing
             '----------------------------------------------------
             '               Compare file columns vs db columns
             '                   remove file if columns were changed
@@ -696,14 +696,14 @@ ErrHandle:
             '-----------------------------------------------
             '                   Get backup action code to update event log
             '-----------------------------------------------
-            CSV_False = ""
-            ActionBackupCode = Start_CSV_backup(filename, mCSV_BKOption, mBackupFolder, CSV_False)
+            CSV_ErrFile = ""
+            ActionBackupCode = Start_CSV_backup(filename, mCSV_BKOption, mBackupFolder, CSV_ErrFile)
             If ActionBackupCode = 20 Then
-                RaiseEvent DB_Insert_Error(300, CSV_False)
+                RaiseEvent DB_Insert_Error(300, CSV_ErrFile)
             ElseIf ActionBackupCode = 30 Then
-                RaiseEvent DB_Insert_Error(301, CSV_False)
+                RaiseEvent DB_Insert_Error(301, CSV_ErrFile)
             ElseIf ActionBackupCode = 40 Then
-                RaiseEvent DB_Insert_Error(302, CSV_False)
+                RaiseEvent DB_Insert_Error(302, CSV_ErrFile)
             End If
             '-----------------------------------------------
             '       A file left in the folder (option 0, 1 or a failed

@@ -231,7 +231,7 @@ LO:
         On Error GoTo LO
         Dim ColName As String()
         Dim res As Integer
-        Dim white As Boolean = False
+        Dim tblColFound As Boolean = False
         Create_DB = 0
         '/check if access db and table is exited
         If (File.Exists(mSQLWorker.DBPath) And mDB_Table_status <> 3 And mDB_Table_status <> 5) Then
@@ -256,7 +256,7 @@ LO:
             If mSQL_setting.SQL_table_columns <> "" Then
                 If GetTableColumn(mSQL_setting.SQL_table_columns, ColName) = 1 Then
                     '/table column found, create new table is ok
-                    white = True
+                    tblColFound = True
                 End If
             Else
                 MsgBox("Unable to find the table column name to be created !" & vbNewLine & vbNewLine & _
@@ -268,7 +268,7 @@ LO:
         ElseIf (mDB_Table_status = 2) Or (mDB_Table_status = 5) Then
             If GetTableColumn(CSV_tblname, ColName) = 1 Then
                 Call Update_CSVCol_XML(CSV_tblname)
-                white = True
+                tblColFound = True
             Else
                 MsgBox("Failed to create table column from CSV file !" & vbNewLine & vbNewLine & _
                        "Please check your CSV file if it is containing the valid table column name.", MsgBoxStyle.Critical, "Flatdata error")
@@ -283,7 +283,7 @@ LO:
         '/start create db
         If Not File.Exists(mSQLWorker.DBPath) Then
             If mSQLWorker.CreateDatabase(0, "") = 1 Then
-                If white = True Then
+                If tblColFound = True Then
                     ' Create_table results 1 and 3 both count as success. Any other result ends
                     ' the program.
                     res = mSQLWorker.Create_table(mSQLWorker.DBPath, mSQLWorker.DBTablename, ColName)
@@ -298,7 +298,7 @@ LO:
                 MsgBox("Failed to create the record database...", MsgBoxStyle.Critical, "Flatdata error")
                 End
             End If
-        ElseIf white = True Then 'db found
+        ElseIf tblColFound = True Then 'db found
             ''//if rec table not found in db
             If mSQLWorker.IsDBTable(mSQLWorker.DBPath, mSQLWorker.DBTablename, "") <> 1 Then
                 '/create table
@@ -371,25 +371,25 @@ LO:
     End Sub
 
     Private Sub SQL_Insert_Completed(ByVal ThreadID As String, ByVal ExitCode As Integer) Handles mSQLWorker.DB_Insert_write_completed
-        Dim cc As Boolean = False
+        Dim slotReset As Boolean = False
         Change_Icon(Application.StartupPath & "\SQL_conv.ico", n_Icon)
         n_Icon.Text = "Flatdata version 1.56D - Running..."
         ' Thread IDs csv1 to csv3 map to insert slots 0 to 2, compared without regard to case.
         If (ThreadID.ToLower = "csv1") Then
             mSQLWorker.Reset_Insert_Thread_status(0)
-            cc = True
+            slotReset = True
         End If
         If (ThreadID.ToLower = "csv2") Then
             mSQLWorker.Reset_Insert_Thread_status(1)
-            cc = True
+            slotReset = True
         End If
         If (ThreadID.ToLower = "csv3") Then
             mSQLWorker.Reset_Insert_Thread_status(2)
-            cc = True
+            slotReset = True
         End If
         ' mStartConvert becomes True only when the finished thread was csv1, csv2 or csv3, so an
         ' unknown ID leaves polling off.
-        If Not mRestartSQLApp Then mStartConvert = cc
+        If Not mRestartSQLApp Then mStartConvert = slotReset
         If (ExitCode = 0) Then
         ElseIf (ExitCode = 1) Then
         ElseIf (ExitCode = 2) Then
